@@ -38,6 +38,7 @@ Partial Class FormODChart
         Me.DloadToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.MergeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.Take5ToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PlotToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OverlayToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.NextToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -101,7 +102,7 @@ Partial Class FormODChart
         '
         'DataToolStripMenuItem
         '
-        Me.DataToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CollectToolStripMenuItem, Me.GridViewToolStripMenuItem, Me.PredictToolStripMenuItem, Me.ReduceToolStripMenuItem, Me.DloadToolStripMenuItem, Me.ToolStripSeparator1, Me.MergeToolStripMenuItem})
+        Me.DataToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CollectToolStripMenuItem, Me.Take5ToolStripMenuItem, Me.GridViewToolStripMenuItem, Me.PredictToolStripMenuItem, Me.ReduceToolStripMenuItem, Me.DloadToolStripMenuItem, Me.ToolStripSeparator1, Me.MergeToolStripMenuItem})
         Me.DataToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.Insert
         Me.DataToolStripMenuItem.MergeIndex = 2
         Me.DataToolStripMenuItem.Name = "DataToolStripMenuItem"
@@ -113,6 +114,12 @@ Partial Class FormODChart
         Me.CollectToolStripMenuItem.Name = "CollectToolStripMenuItem"
         Me.CollectToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
         Me.CollectToolStripMenuItem.Text = "&Collect"
+        '
+        'Take5ToolStripMenuItem
+        '
+        Me.Take5ToolStripMenuItem.Name = "Take5ToolStripMenuItem"
+        Me.Take5ToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
+        Me.Take5ToolStripMenuItem.Text = "&Take 5"
         '
         'GridViewToolStripMenuItem
         '
@@ -231,6 +238,7 @@ Partial Class FormODChart
     Friend WithEvents DloadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents MergeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Take5ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PlotToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OverlayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents NextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

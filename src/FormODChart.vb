@@ -218,7 +218,7 @@ Public Class FormODChart
 
 
     ' Handles 'take 5' reading
-    Private Sub take5_Clicked(sender As Object, e As EventArgs)
+    Private Sub take5_Clicked(sender As Object, e As EventArgs) Handles Take5ToolStripMenuItem.Click
 
         Dim clickedItem As ToolStripMenuItem = TryCast(sender, ToolStripMenuItem)
         ' Only a click that comes from a menu item starts a take-5 collection.
@@ -368,8 +368,8 @@ Public Class FormODChart
     '***********************************************************************************
     Private Sub ClosingForm(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
 
-        ' PlotView is read here, before this handler clears it below.
-        If FileManager(FileIndex).Dirty And Not FileManager(FileIndex).PlotView Then
+        ' No save prompt appears while a grid view of this file is open.
+        If FileManager(FileIndex).Dirty And Not FileManager(FileIndex).GridView Then
 
             If MsgBox("The document has been changed." & vbNewLine & vbNewLine & _
                        "Do you want to save the changes?", VB.MsgBoxStyle.YesNo Or VB.MsgBoxStyle.Question, Text) = MsgBoxResult.Yes Then
@@ -505,12 +505,12 @@ Public Class FormODChart
             FormMain.SaveMRU(fileName)
 
             Dim tmpsplit() As String
-            tmpsplit = fileName.Split("\")
+            tmpsplit = fileName.Split(Path.DirectorySeparatorChar)
             fileName = ""
-            ' This rebuilds the directory with a trailing backslash and drops the file name.
+            ' This rebuilds the directory with a trailing separator and drops the file name.
             ' "D:\a\b.zod" becomes "D:\a\".
             For part As Integer = 0 To UBound(tmpsplit) - 1
-                fileName = fileName & tmpsplit(part) & "\"
+                fileName = fileName & tmpsplit(part) & Path.DirectorySeparatorChar
             Next
 
             SaveDirectory = fileName

@@ -321,14 +321,14 @@ Public Class FormODGrid
 
             'get directory name
             Dim tField() As String
-            ' The directory keeps its trailing backslash. For example, "C:\Data\run1.zod" gives
+            ' The directory keeps its trailing separator. For example, "C:\Data\run1.zod" gives
             ' "C:\Data\".
-            tField = fileName.Split("\")
+            tField = fileName.Split(Path.DirectorySeparatorChar)
 
             fileName = ""
 
             For factorCounter = 0 To UBound(tField) - 1
-                fileName = fileName & tField(factorCounter) & "\"
+                fileName = fileName & tField(factorCounter) & Path.DirectorySeparatorChar
             Next
             SaveDirectory = fileName
             ' Stored under the current user's registry hive.
@@ -797,6 +797,11 @@ Public Class FormODGrid
 
     Private Sub ToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem2.Click
         DownloadSavedSamples(dPointer)
+        FileManager(FileIndex).Dirty = True
+        If FileManager(FileIndex).PlotView Then
+            FormMain.UpdateODChart(FileIndex)
+        End If
+        Call UpdateData()
     End Sub
 
     Private Sub MergeConstituentsToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles MergeConstituentsToolStripMenuItem.Click

@@ -1,0 +1,6 @@
+''' <summary>
+''' Shown by FormMain while the program starts; FormReadSample closes it once it has loaded.
+''' </summary>
+Public Class FormSplashScreen
+
+End Class
