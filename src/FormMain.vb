@@ -43,11 +43,15 @@ Public Class FormMain
         SearchToolStripMenuItem.Enabled = isDoc
     End Sub
 
-    ' The menus follow the document's state as it is now, which may have changed since it was
-    ' activated.
-    Private Sub MenuOpening(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileToolStripMenuItem.DropDownOpening, EditToolStripMenuItem.DropDownOpening
+    ' The menus follow the active document's state as it is now, which may have changed since it
+    ' was activated; with no document they are off.
+    Private Sub UpdateMenus(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileToolStripMenuItem.DropDownOpening, EditToolStripMenuItem.DropDownOpening, Me.MdiChildActivate
         Dim doc As Object = ActiveMdiChild
-        If TypeOf doc Is FormODGrid Or TypeOf doc Is FormODChart Then doc.UpdateODMenus()
+        If TypeOf doc Is FormODGrid Or TypeOf doc Is FormODChart Then
+            doc.UpdateODMenus()
+        Else
+            EnableMenus("", False, False)
+        End If
     End Sub
 
     Public Sub GridView(ByVal fileIndex As Integer)
@@ -225,7 +229,6 @@ Public Class FormMain
         Dim i As Integer
         view.Text = "Regression: " & FileManager(mlrPointer).Name
         view.MdiParent = Me
-        AddHandler view.Activated, Sub() EnableMenus("", False, False)
         table.Dock = DockStyle.Fill
         table.ReadOnly = True
         table.AllowUserToAddRows = False
