@@ -64,4 +64,51 @@ Public MustInherit Class ProgramTest
         End Get
     End Property
 
+
+#Region "Documents"
+
+    ''' <summary>A .zod line: ID, 14 ODs, 2 temperatures, 12 constituents, 4 predictions, time.</summary>
+    Public Shared Function SampleLine(ByVal id As String, ByVal level As Double, Optional ByVal con1 As Double = 0) As String
+        Dim fields As New List(Of String) From {id}
+        For i As Integer = 1 To 14
+            fields.Add(CStr(level + i / 100))
+        Next
+        fields.AddRange({"0.25", "0.22", CStr(con1)})
+        For i As Integer = 2 To 16
+            fields.Add("0")
+        Next
+        fields.Add("12/16/2026 10:00:00 AM")
+        Return String.Join(vbTab, fields)
+    End Function
+
+    Protected Function WriteZod(ByVal name As String, ByVal count As Integer) As String
+        Dim fileName As String = Path.Combine(Folder, name)
+        File.WriteAllText(fileName, String.Join(vbCrLf, Enumerable.Range(1, count).Select(Function(i) SampleLine("S" & i, i))))
+        Return fileName
+    End Function
+
+    Protected Function OpenZod(ByVal fileName As String, ByVal ParamArray thenAnswers() As Action(Of Form)) As FormODChart
+        OnModal(ChooseFile(fileName))
+        For Each answer As Action(Of Form) In thenAnswers
+            OnModal(answer)
+        Next
+        Menu("File", "Open...")
+        Return CType(Active, FormODChart)
+    End Function
+
+    Protected Function Samples(ByVal view As Object) As SampleFile
+        Return SampleFiles(FileManager(view.FileIndex).sIndex)
+    End Function
+
+    Protected Function IDs(ByVal view As Object) As String
+        Dim s As SampleFile = Samples(view)
+        Return String.Join(",", Enumerable.Range(1, s.numSamples).Select(Function(i) s.SampleArray(i).ID))
+    End Function
+
+    Protected Function Footer(ByVal plot As FormODChart) As String
+        Return plot.Chart.Titles(1).Text.Split({"   "}, StringSplitOptions.None)(0)
+    End Function
+
+#End Region
+
 End Class
