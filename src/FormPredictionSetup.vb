@@ -4,7 +4,7 @@
 ''' </summary>
 Public Class FormPredictionSetup
 
-    Private Sub FormPredictionSetup_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub FormPredictionSetup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lblFileName.Text = If(FileManager(predPointer).Name = "", "Document " & (predPointer + 1), FileManager(predPointer).Name)
         cboProduct.Items.Clear()
         If Not Get50ProductForPred(cProds50) Then
