@@ -5,7 +5,12 @@
 ''' </summary>
 Public Class FormMLRProgress
 
-    Private Sub FormMLRProgress_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    ' The work starts once the window is up, so that it shows its progress.
+    Private Sub FormMLRProgress_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        BeginInvoke(New MethodInvoker(AddressOf RunReduction))
+    End Sub
+
+    Private Sub RunReduction()
         Dim result As MLRResult
         Dim cons As New List(Of Integer)
         For c As Integer = 1 To 12
@@ -20,7 +25,7 @@ Public Class FormMLRProgress
             Application.DoEvents()
             If mlrCancelled Then Exit For
             If Not Reduce(FileManager(mlrPointer).sIndex, c, result) Then
-                MsgBox("Constituent " & c & " cannot be reduced: too few samples with values for the filters chosen.", MsgBoxStyle.Exclamation, "Reduce")
+                MsgBox("Constituent " & c & " cannot be reduced with the samples and filters chosen.", MsgBoxStyle.Exclamation, "Reduce")
                 Exit For
             End If
             mlrResults.Add(result)

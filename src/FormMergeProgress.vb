@@ -4,7 +4,12 @@
 ''' </summary>
 Public Class FormMergeProgress
 
-    Private Sub FormMergeProgress_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    ' The work starts once the window is up, so that it shows its progress.
+    Private Sub FormMergeProgress_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        BeginInvoke(New MethodInvoker(AddressOf RunMerge))
+    End Sub
+
+    Private Sub RunMerge()
         Dim merged As Integer = 0
         lblStatus.Text = "Merging " & mergeConFile
         barProgress.Maximum = numMergeCons

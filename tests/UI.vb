@@ -50,6 +50,7 @@ Public Module UI
     End Sub
 
     Public Sub ResetModals()
+        If Not watcher.Enabled Then AddHandler Application.ThreadException, Sub(sender, e) Unexpected.Add("Exception: " & e.Exception.ToString())
         answers.Clear()
         handled.Clear()
         Unexpected.Clear()
@@ -70,8 +71,17 @@ Public Module UI
         If modal Is Nothing Then
             seenSince = Date.MinValue
         ElseIf answers.Count > 0 Then
+            ' Answered from the message loop, not from this tick, so that a window the answer
+            ' opens in turn can be answered too.
             handled.Add(modal)
-            answers.Dequeue()(modal)
+            Dim answer As Action(Of Form) = answers.Dequeue()
+            modal.BeginInvoke(New Action(Sub()
+                                             Try
+                                                 answer(modal)
+                                             Catch ex As Exception
+                                                 Unexpected.Add("Answer to " & modal.Text & " failed: " & ex.Message)
+                                             End Try
+                                         End Sub))
         ElseIf seenSince = Date.MinValue Then
             seenSince = Now
         ElseIf Now > seenSince.AddSeconds(3) Then
