@@ -45,13 +45,20 @@ Public Class FormMain
 
     ' The menus follow the active document's state as it is now, which may have changed since it
     ' was activated; with no document they are off.
-    Private Sub UpdateMenus(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileToolStripMenuItem.DropDownOpening, EditToolStripMenuItem.DropDownOpening, Me.MdiChildActivate
+    Private Sub UpdateMenus(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileToolStripMenuItem.DropDownOpening, EditToolStripMenuItem.DropDownOpening
         Dim doc As Object = ActiveMdiChild
         If TypeOf doc Is FormODGrid Or TypeOf doc Is FormODChart Then
             doc.UpdateODMenus()
         Else
             EnableMenus("", False, False)
         End If
+    End Sub
+
+    ' A plot view changes the samples without redrawing the grid views of its file, so a grid view
+    ' is brought up to date when the user turns to it.
+    Private Sub FormMain_MdiChildActivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.MdiChildActivate
+        If TypeOf ActiveMdiChild Is FormODGrid Then CType(ActiveMdiChild, FormODGrid).UpdateData()
+        UpdateMenus(sender, e)
     End Sub
 
     Public Sub GridView(ByVal fileIndex As Integer)

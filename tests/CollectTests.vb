@@ -81,4 +81,25 @@ Public Class CollectTests
         Assert.IsTrue(MenuEnabled("Data", "Collect"))
     End Sub
 
+    <Test>
+    Public Sub DownloadSavedSamplesAppendsTheInstrumentsSamplesInEitherView()
+        Dim plot As FormODChart = OpenZod(WriteZod("d.zod", 1))
+        Menu("Data", "Grid View")
+        Dim grid As FormODGrid = CType(Active, FormODGrid)
+        Menu("Data", "Download Saved Samples")
+        Dim saved As String = String.Join(",", DataLines("saved.txt").Select(Function(l) l(0)))
+        Assert.AreEqual("S1," & saved, IDs(grid))
+        Assert.AreEqual(4, grid.Spread.RowCount, "the grid shows them")
+        Assert.IsTrue(FileManager(grid.FileIndex).Dirty)
+        StringAssert.EndsWith("of 4", Footer(plot))
+
+        plot.Activate()
+        Menu("Data", "Download Saved Samples")
+        Assert.AreEqual("S1," & saved & "," & saved, IDs(plot))
+        Assert.AreEqual("Sample 1 of 7", Footer(plot))
+        grid.Activate()
+        Pump()
+        Assert.AreEqual(7, grid.Spread.RowCount, "the grid view is up to date when the user turns to it")
+    End Sub
+
 End Class
