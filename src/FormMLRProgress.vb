@@ -11,7 +11,7 @@ Public Class FormMLRProgress
     End Sub
 
     Private Sub RunReduction()
-        Dim result As MLRResult
+        Dim result As New MLRResult
         Dim cons As New List(Of Integer)
         For c As Integer = 1 To 12
             If ConOptions(c) Then cons.Add(c)

@@ -1,17 +1,32 @@
 ''' <summary>
-''' Starts the stand-in instrument once for all tests.
+''' Starts the stand-in instrument once for all tests, and gives the user's settings back after.
 ''' </summary>
 <SetUpFixture>
 Public Class InstrumentFixture
 
+    Private ReadOnly settings As New Dictionary(Of String, Object)
+
     <OneTimeSetUp>
     Public Sub StartIt()
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(SettingsKey.Substring(18))
+            For Each name As String In key.GetValueNames()
+                settings(name) = key.GetValue(name)
+            Next
+        End Using
         StartInstrument()
     End Sub
 
     <OneTimeTearDown>
     Public Sub StopIt()
         StopInstrument()
+        Using key As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(SettingsKey.Substring(18))
+            For Each name As String In key.GetValueNames().Where(Function(n) Not settings.ContainsKey(n))
+                key.DeleteValue(name)
+            Next
+            For Each setting As KeyValuePair(Of String, Object) In settings
+                key.SetValue(setting.Key, setting.Value)
+            Next
+        End Using
     End Sub
 
 End Class
