@@ -92,6 +92,9 @@ Public Class FormMLRSetup
             FormMLRProgress.ShowDialog()
             If mlrSuccess Then
                 FormMain.MLRView()
+                ' Closed as well as hidden: Mono leaves the document windows disabled after a
+                ' dialog that only hides itself.
+                Me.Close()
             Else
                 Me.Close()
             End If

@@ -235,6 +235,7 @@ Public Class FormMain
         Dim table As New DataGridView
         Dim i As Integer
         view.Text = "Regression: " & FileManager(mlrPointer).Name
+        view.Size = New Size(480, 560)
         view.MdiParent = Me
         table.Dock = DockStyle.Fill
         table.ReadOnly = True

@@ -16,7 +16,7 @@ Public Module ModComm
     ''' </summary>
     Private Function Ask(ByVal command As String) As List(Of String)
         If My.Computer.Registry.GetValue(settingsKey, "InstrumentHost", Nothing) Is Nothing Then
-            My.Computer.Registry.SetValue(settingsKey, "InstrumentHost", "localhost")
+            My.Computer.Registry.SetValue(settingsKey, "InstrumentHost", "127.0.0.1")
         End If
         If My.Computer.Registry.GetValue(settingsKey, "InstrumentPort", Nothing) Is Nothing Then
             My.Computer.Registry.SetValue(settingsKey, "InstrumentPort", "5025")

@@ -61,6 +61,8 @@ Public MustInherit Class ProgramTest
 
     <TearDown>
     Public Sub EndProgram()
+        Pump()
+        Dim disabled As String = String.Join(", ", Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible AndAlso Not f.Modal AndAlso Not TakesInput(f)).Select(Function(f) f.Text))
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             f.Dispose()
         Next
@@ -70,6 +72,7 @@ Public MustInherit Class ProgramTest
         ResetModals()
         Assert.AreEqual("", unexpected, "Windows nobody answered")
         Assert.AreEqual(0, pending, "Answers to windows that never opened")
+        Assert.AreEqual("", disabled, "Windows left without input")
     End Sub
 
     ''' <summary>The document window the user works in.</summary>

@@ -107,6 +107,15 @@ Public Module UI
         Return String.Join(" ", texts.Where(Function(t) t <> ""))
     End Function
 
+    ''' <summary>
+    ''' Whether a window takes the user's clicks and keys: Mono's own record of it, which a modal
+    ''' dialog changes while it is open.
+    ''' </summary>
+    Public Function TakesInput(ByVal f As Form) As Boolean
+        Dim xplat As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI")
+        Return CBool(xplat.GetMethod("IsEnabled", Reflection.BindingFlags.Static Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic).Invoke(Nothing, {f.Handle}))
+    End Function
+
     Public Function FindControl(Of T As Control)(ByVal parent As Control, ByVal match As Func(Of T, Boolean)) As T
         For Each c As Control In parent.Controls
             If TypeOf c Is T AndAlso match(CType(c, T)) Then Return CType(c, T)
