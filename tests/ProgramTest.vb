@@ -43,6 +43,8 @@ Public MustInherit Class ProgramTest
     Public Sub StartProgram()
         Folder = Path.Combine(Path.GetTempPath(), "caltest-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
+        ' The program writes its temporary copy, C:\Data\tmp.zod, to the working folder here.
+        Environment.CurrentDirectory = Folder
         ReDim FileManager(-1)
         ReDim SampleFiles(-1)
         isCollecting = -1
@@ -67,6 +69,8 @@ Public MustInherit Class ProgramTest
             f.Dispose()
         Next
         Pump()
+        Environment.CurrentDirectory = Path.GetTempPath()
+        Directory.Delete(Folder, True)
         Dim unexpected As String = String.Join(" | ", UI.Unexpected)
         Dim pending As Integer = PendingAnswers
         ResetModals()
