@@ -222,7 +222,7 @@ Public Class DocumentTests
     End Sub
 
     <Test>
-    Public Sub NextPreviousOverlayAndShowAllMoveThroughThePlot()
+    Public Sub NextPreviousOverlayShowAllAndClickMoveThroughThePlot()
         Dim plot As FormODChart = OpenZod(WriteZod("p.zod", 3))
         Assert.IsFalse(MenuEnabled("Plot", "Previous"))
         Menu("Plot", "Next")
@@ -245,6 +245,13 @@ Public Class DocumentTests
         Dim focus = plot.Chart.Series(plot.Chart.Series.Count - 1)
         Assert.AreEqual(Samples(plot).SampleArray(1).OD(5), focus.Points(4).YValues(0), 0.000001)
         Assert.AreEqual(Color.Red, focus.Color)
+
+        ' A click on the line of the third sample focuses it.
+        Dim area = plot.Chart.ChartAreas(0)
+        Dim x As Integer = area.AxisX.ValueToPixelPosition(Wavelength(7))
+        Dim y As Integer = area.AxisY.ValueToPixelPosition(Samples(plot).SampleArray(3).OD(7))
+        GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(plot.Chart, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        StringAssert.StartsWith("Sample 3 of 3", Footer(plot))
     End Sub
 
     <Test>
