@@ -7,8 +7,10 @@ Public Class DocumentTests
 
     <Test>
     Public Sub OpenShowsTheFileAndRefusesOthers()
-        Dim plot As FormODChart = OpenZod(WriteZod("good.zod", 3))
-        Assert.AreEqual("S1,S2,S3", IDs(plot))
+        Dim good As String = WriteZod("good.zod", 3)
+        File.AppendAllText(good, vbCrLf & "not a sample" & vbCrLf & SampleLine("S5", 5))
+        Dim plot As FormODChart = OpenZod(good)
+        Assert.AreEqual("S1,S2,S3", IDs(plot), "reading stops at a line that is not a sample")
         Assert.AreEqual(1.01, Samples(plot).SampleArray(1).OD(1), 0.000001)
         StringAssert.StartsWith("Sample 1 of 3", Footer(plot))
         Assert.IsFalse(FileManager(plot.FileIndex).Dirty)
