@@ -249,11 +249,9 @@ Public Class FormMain
         Next
         Dim labels As New List(Of String)
         labels.Add("K0")
-        For i = 1 To numWavelengths
-            labels.Add("K " & Wavelength(i))
+        For i = 1 To numWavelengths + numTemps
+            labels.Add("K " & FilterName(i))
         Next
-        labels.Add(If(numTemps = 1, "K AmbT", "K SmpT"))
-        If numTemps > 1 Then labels.Add("K AmbT")
         labels.AddRange({"R squared", "SEC", "Samples", "Tumbled"})
         For Each label As String In labels
             table.Rows(table.Rows.Add()).HeaderCell.Value = label

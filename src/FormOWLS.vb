@@ -20,22 +20,16 @@ Public Class FormOWLS
         Next
         For f = 1 To numWavelengths + numTemps
             Dim row As Integer = Table.Rows.Add()
-            If f <= numWavelengths Then
-                Table.Rows(row).HeaderCell.Value = CStr(Wavelength(f))
-            Else
-                Table.Rows(row).HeaderCell.Value = If(f = numWavelengths + numTemps, "AmbT", "SmpT")
-            End If
+            Table.Rows(row).HeaderCell.Value = FilterName(f)
             For Each column As DataGridViewColumn In Table.Columns
                 c = CInt(column.Name.Substring(3))
                 Dim x As New List(Of Double)
                 Dim y As New List(Of Double)
                 For i = 1 To SampleFiles(sIndex).numSamples
-                    With SampleFiles(sIndex).SampleArray(i)
-                        If .Con(c) <> 0 Then
-                            x.Add(If(f <= numWavelengths, .OD(f), .Temp(f - numWavelengths)))
-                            y.Add(.Con(c))
-                        End If
-                    End With
+                    If SampleFiles(sIndex).SampleArray(i).Con(c) <> 0 Then
+                        x.Add(FilterValue(SampleFiles(sIndex).SampleArray(i), f))
+                        y.Add(SampleFiles(sIndex).SampleArray(i).Con(c))
+                    End If
                 Next
                 Table.Rows(row).Cells(column.Index).Value = Correlation(x, y)
             Next

@@ -24,9 +24,16 @@ Public Module ModMLR
     Public mlrResults As New List(Of MLRResult)
 
     ' Filter f of a sample: OD(f) up to numWavelengths, then the temperatures.
-    Private Function FilterValue(ByVal s As Sample, ByVal f As Integer) As Double
+    Public Function FilterValue(ByVal s As Sample, ByVal f As Integer) As Double
         If f <= numWavelengths Then Return s.OD(f)
         Return s.Temp(f - numWavelengths)
+    End Function
+
+    ' Name of filter f as FormMLRSetup lists it: the wavelength, then SmpT (with two
+    ' temperatures) and AmbT.
+    Public Function FilterName(ByVal f As Integer) As String
+        If f <= numWavelengths Then Return CStr(Wavelength(f))
+        Return If(f = numWavelengths + numTemps, "AmbT", "SmpT")
     End Function
 
     ''' <summary>

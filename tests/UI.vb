@@ -157,24 +157,24 @@ Public Module UI
     ''' Opens a menu of the main window and clicks one of its items, as a user does.
     ''' </summary>
     Public Sub Menu(ByVal top As String, ByVal item As String)
-        Dim topItem As ToolStripMenuItem = Main.MainMenuStrip.Items.Cast(Of ToolStripItem)().OfType(Of ToolStripMenuItem)().First(Function(m) m.Text.Replace("&", "") = top)
-        topItem.ShowDropDown()
-        Pump(50)
-        Dim subItem As ToolStripItem = topItem.DropDownItems.Cast(Of ToolStripItem)().First(Function(m) m.Text.Replace("&", "") = item)
-        Dim enabled As Boolean = subItem.Enabled
-        topItem.HideDropDown()
-        If Not enabled Then Throw New InvalidOperationException(top & " > " & item & " is disabled.")
+        Dim subItem As ToolStripItem = MenuItem(top, item)
+        If Not subItem.Enabled Then Throw New InvalidOperationException(top & " > " & item & " is disabled.")
         subItem.PerformClick()
         Pump(50)
     End Sub
 
     Public Function MenuEnabled(ByVal top As String, ByVal item As String) As Boolean
-        Dim topItem As ToolStripMenuItem = Main.MainMenuStrip.Items.Cast(Of ToolStripItem)().OfType(Of ToolStripMenuItem)().First(Function(m) m.Text.Replace("&", "") = top)
+        Return MenuItem(top, item).Enabled
+    End Function
+
+    ' An item of a main window menu, as it stands once the menu has been opened and closed.
+    Private Function MenuItem(ByVal top As String, ByVal item As String) As ToolStripItem
+        Dim topItem As ToolStripMenuItem = Main.MainMenuStrip.Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text.Replace("&", "") = top)
         topItem.ShowDropDown()
         Pump(50)
-        Dim enabled As Boolean = topItem.DropDownItems.Cast(Of ToolStripItem)().First(Function(m) m.Text.Replace("&", "") = item).Enabled
+        Dim subItem As ToolStripItem = topItem.DropDownItems.Cast(Of ToolStripItem)().First(Function(m) m.Text.Replace("&", "") = item)
         topItem.HideDropDown()
-        Return enabled
+        Return subItem
     End Function
 
 #End Region
