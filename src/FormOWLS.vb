@@ -18,6 +18,8 @@ Public Class FormOWLS
                 End If
             Next
         Next
+        ' A DataGridView takes no rows without columns: with no constituent values the table stays empty.
+        If Table.Columns.Count = 0 Then Exit Sub
         For f = 1 To numWavelengths + numTemps
             Dim row As Integer = Table.Rows.Add()
             Table.Rows(row).HeaderCell.Value = FilterName(f)

@@ -22,15 +22,33 @@ Public Class OWLSTests
                     Next
                     Click(f, "Close")
                 End Sub)
-        ' The key as the window receives it (Mono's SendKeys does not reach a window here).
-        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(plot, {New KeyEventArgs(Keys.Control Or Keys.Alt Or Keys.O)})
-        Pump(500)
+        CtrlAltO(plot)
         Assert.AreEqual(1, table.Columns.Count, "only Con 1 has values")
         Assert.AreEqual("Con 1", table.Columns(0).HeaderText)
         Assert.AreEqual(16, cells.Count, "each wavelength, SmpT and AmbT")
         Assert.AreEqual("1.0000", cells("906"), "OD at 906 nm follows Con 1 exactly")
         Assert.Less(Math.Abs(Val(cells("850"))), 0.99)
         Assert.AreEqual("", cells("SmpT"), "SmpT does not vary")
+    End Sub
+
+    <Test>
+    Public Sub CtrlAltOOnADocumentWithoutConstituentValuesShowsAnEmptyTable()
+        Dim plot As FormODChart = OpenZod(WriteZod("nocon.zod", 3))
+        Dim columns As Integer = -1
+        OnModal(Sub(f)
+                    columns = CType(f, FormOWLS).Table.Columns.Count
+                    Click(f, "Close")
+                End Sub)
+        CtrlAltO(plot)
+        Assert.AreEqual(0, columns)
+        Assert.AreSame(plot, Active)
+        Assert.AreEqual(3, Samples(plot).numSamples)
+    End Sub
+
+    ' The key as the window receives it (Mono's SendKeys does not reach a window here).
+    Private Sub CtrlAltO(ByVal plot As FormODChart)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(plot, {New KeyEventArgs(Keys.Control Or Keys.Alt Or Keys.O)})
+        Pump(500)
     End Sub
 
 End Class
