@@ -108,6 +108,13 @@ Namespace System.Windows.Forms.DataVisualization.Charting
             End Using
         End Sub
 
+        ' A click takes the keyboard focus, as a selectable control does, so that the form's key
+        ' handlers see the keys again after a dialog has closed.
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            Focus()
+            MyBase.OnMouseDown(e)
+        End Sub
+
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             Dim g As Graphics = e.Graphics
             _painting = True
