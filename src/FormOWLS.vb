@@ -40,6 +40,8 @@ Public Class FormOWLS
 
     ' Pearson's r, blank when either set does not vary.
     Private Function Correlation(ByVal x As List(Of Double), ByVal y As List(Of Double)) As String
+        ' Compared on the data: the sums below of a constant set need not come to exactly 0.
+        If x.Min() = x.Max() Or y.Min() = y.Max() Then Return ""
         Dim meanX As Double = x.Average()
         Dim meanY As Double = y.Average()
         Dim sxy, sxx, syy As Double
@@ -48,7 +50,6 @@ Public Class FormOWLS
             sxx = sxx + (x(i) - meanX) ^ 2
             syy = syy + (y(i) - meanY) ^ 2
         Next
-        If sxx = 0 Or syy = 0 Then Return ""
         Return (sxy / Math.Sqrt(sxx * syy)).ToString("F4")
     End Function
 

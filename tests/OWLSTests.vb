@@ -8,7 +8,7 @@ Public Class OWLSTests
         For n As Integer = 1 To 12
             Dim con As Double = 10 + random.NextDouble() * 5
             Dim ods As IEnumerable(Of Double) = Enumerable.Range(1, 14).Select(Function(i) If(i = 5, 2 + con / 10, 2 + random.NextDouble()))
-            lines.Add("O" & n & vbTab & String.Join(vbTab, ods) & vbTab & "0.25" & vbTab & (0.2 + random.NextDouble() / 10) & vbTab & con & String.Concat(Enumerable.Repeat(vbTab & "0", 15)) & vbTab & "now")
+            lines.Add("O" & n & vbTab & String.Join(vbTab, ods) & vbTab & "0.22" & vbTab & (0.2 + random.NextDouble() / 10) & vbTab & con & String.Concat(Enumerable.Repeat(vbTab & "0", 15)) & vbTab & "now")
         Next
         File.WriteAllLines(Path.Combine(Folder, "owls.zod"), lines)
         Dim plot As FormODChart = OpenZod(Path.Combine(Folder, "owls.zod"))
