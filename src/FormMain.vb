@@ -7,7 +7,6 @@ Imports System.IO
 ''' </summary>
 Public Class FormMain
 
-    Private Const settingsKey As String = "HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ"
     Private Const numMRU As Integer = 4
 
     ''' <summary>

@@ -8,8 +8,6 @@ Imports System.Net.Sockets
 ''' </summary>
 Public Module ModComm
 
-    Private Const settingsKey As String = "HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ"
-
     ''' <summary>
     ''' Sends one command and returns the answer's lines, without END. Nothing, after one message
     ''' to the user, when the instrument does not answer.

@@ -13,6 +13,9 @@ Public Module ModInstrumentSettings
     ' K0, one K per wavelength, then one per temperature.
     Public numKs As Integer = 1 + numWavelengths + numTemps
 
+    ' The registry key that holds the program's settings.
+    Public Const SettingsKey As String = "HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ"
+
     ' Settings read by FormNewFile.
     Public compliance As Integer = 1
     Public has2Channels As Boolean = True

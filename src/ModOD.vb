@@ -36,7 +36,7 @@ Public Module ModOD
     Public FileManager(-1) As ManagedFile
     Public SampleFiles(-1) As SampleFile
 
-    Public SaveDirectory As String = If(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "SaveDirectory", Nothing), "C:\Data\")
+    Public SaveDirectory As String = If(My.Computer.Registry.GetValue(SettingsKey, "SaveDirectory", Nothing), "C:\Data\")
 
     Public FileToOpen As String = ""         ' type chosen in FormNewFile
     Public isCollecting As Integer = -1     ' SampleFiles index being collected into, -1 for none

@@ -7,8 +7,6 @@ Imports System.Net.Sockets
 ''' </summary>
 Public Module UI
 
-    Public Const SettingsKey As String = "HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ"
-
     ' The program's own default form instances (My.Forms).
     Friend ReadOnly Property Forms As Global.Calibration_Software.My.MyProject.MyForms
         Get
