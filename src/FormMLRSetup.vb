@@ -92,12 +92,10 @@ Public Class FormMLRSetup
             FormMLRProgress.ShowDialog()
             If mlrSuccess Then
                 FormMain.MLRView()
-                ' Closed as well as hidden: Mono leaves the document windows disabled after a
-                ' dialog that only hides itself.
-                Me.Close()
-            Else
-                Me.Close()
             End If
+            ' Closed, not only hidden: Mono leaves the document windows disabled after a dialog
+            ' that only hides itself.
+            Me.Close()
         End If
     End Sub
     Private Sub listFilters_SelectedIndexChanged(sender As Object, e As EventArgs) Handles listFilters.SelectedIndexChanged

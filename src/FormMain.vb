@@ -242,7 +242,6 @@ Public Class FormMain
         table.RowHeadersWidth = 90
         view.Controls.Add(table)
 
-        table.Columns.Clear()
         For Each result As MLRResult In mlrResults
             table.Columns.Add("Con" & result.con, "Con " & result.con)
         Next
