@@ -415,7 +415,7 @@ Public Class FormReadSample
         ' appears on the page.
         e.Graphics.MeasureString("" + vbCrLf + vbCrLf + vbCrLf + Mid(printOut, l + 1), myFont, New SizeF(vWidth, vHeight), sf, vPrintableArea, numChars)
         e.Graphics.DrawString(mytext, sectionFont, System.Drawing.Brushes.Black, bounds, sf)
-        e.Graphics.DrawLine(Drawing.Pens.Black, vLeft, vTop + 20, vWidth, vTop + 20)
+        e.Graphics.DrawLine(Drawing.Pens.Black, vLeft, vTop + 20, vLeft + vWidth, vTop + 20)
 
         ' The three blank lines leave room for the heading and rule drawn above in the same
         ' bounds.
@@ -434,6 +434,10 @@ Public Class FormReadSample
             e.HasMorePages = False
             l = 0
         End If
+
+        myFont.Dispose()
+        sectionFont.Dispose()
+        sf.Dispose()
 
     End Sub
 
