@@ -186,6 +186,7 @@ Public Class FormODChart
             Dim reply = MsgBox("File must be saved before reduction." & vbNewLine & vbNewLine & "Do you wish to save it now?", VB.MsgBoxStyle.YesNo Or MsgBoxStyle.Question, Me.Text)
             If reply = MsgBoxResult.Yes Then
                 SaveFile()
+                If FileManager(FileIndex).Dirty Then Exit Sub
             Else
                 Exit Sub
             End If
@@ -327,8 +328,8 @@ Public Class FormODChart
 
 
         ' The field count of the first line must equal ODFileSize(). Subtracting 1 on both sides
-        ' compares tab counts, which is the same test.
-        If sTmp.Split(vbTab).Length - 1 <> ODFileSize() - 1 Then
+        ' compares tab counts, which is the same test. An empty file is a document without samples.
+        If sTmp IsNot Nothing AndAlso sTmp.Split(vbTab).Length - 1 <> ODFileSize() - 1 Then
 
             Me.Hide()
             VB.MsgBox("ZOD file format is incorrect for this instrument.", MsgBoxStyle.Exclamation, "Incorrect File.")
@@ -414,9 +415,9 @@ Public Class FormODChart
                         System.IO.Directory.CreateDirectory(SaveDirectory)
                     End If
 
-                    ' The temporary copy is written first. Only the second call updates the MRU
-                    ' list, SaveDirectory, the title and Dirty.
-                    SaveTheFile("C:\Data\tmp.zod", True)
+                    ' The temporary copy is written first, to SaveDirectory, made just above. Only
+                    ' the second call updates the MRU list, SaveDirectory, the title and Dirty.
+                    SaveTheFile(SaveDirectory & "tmp.zod", True)
                     SaveTheFile(.FileName)
 
                 End If
@@ -448,7 +449,7 @@ Public Class FormODChart
                     System.IO.Directory.CreateDirectory(SaveDirectory)
                 End If
 
-                SaveTheFile("C:\Data\tmp.zod", True)
+                SaveTheFile(SaveDirectory & "tmp.zod", True)
                 SaveTheFile(.FileName)
             End If
         End With
@@ -1109,6 +1110,9 @@ Public Class FormODChart
 
         If firstWave <> Wavelength(1) Then
             MsgBox("Data file format is not compatible with the AccuLean IQ", MsgBoxStyle.Critical, "Error")
+            f.Close()
+            Me.Close()
+            Exit Sub
         End If
 
         Dim sTmp As String           ' Temp sample string
@@ -1181,7 +1185,7 @@ Public Class FormODChart
         Exit Sub
 ErrHandler:
         MsgBox("An error has occured trying to import file.", MsgBoxStyle.Critical, "Error")
-        f.Close()
+        If f IsNot Nothing Then f.Close()
         Exit Sub
     End Sub
 

@@ -214,10 +214,10 @@ Public Class FormODGrid
                         Directory.CreateDirectory(SaveDirectory)
                     End If
 
-                    ' The temporary copy is written first. Each SaveTheFile call sets
-                    ' FileManager(FileIndex).Name, so the real save must come last for the
-                    ' document to keep the chosen name.
-                    Call SaveTheFile("C:\Data\tmp.zod", True)
+                    ' The temporary copy is written first, to SaveDirectory, made just above. Each
+                    ' SaveTheFile call sets FileManager(FileIndex).Name, so the real save must come
+                    ' last for the document to keep the chosen name.
+                    Call SaveTheFile(SaveDirectory & "tmp.zod", True)
                     Call SaveTheFile(.FileName)
                 End If
             End With
@@ -248,7 +248,7 @@ Public Class FormODGrid
                 End If
                 ' Same order as in SaveFile: temporary copy first, chosen file last, so Name ends
                 ' as the chosen file.
-                Call SaveTheFile("C:\Data\tmp.zod", True)
+                Call SaveTheFile(SaveDirectory & "tmp.zod", True)
                 Call SaveTheFile(.FileName)
             End If
         End With
@@ -549,6 +549,7 @@ Public Class FormODGrid
 
             'have to account for array being smaller but just by 1 with each delete
             DeleteSample(dPointer, (IDList(counter) - (counter - 1)))
+            FileManager(FileIndex).Dirty = True
         Next
 
 
@@ -611,7 +612,7 @@ Public Class FormODGrid
             Dim textin As System.Windows.Forms.TextBox = Spread.EditingControl
             'put into clipboard and delete it
 
-            Clipboard.SetText(textin.SelectedText)
+            If textin.SelectedText <> "" Then Clipboard.SetText(textin.SelectedText)
             textin.SelectedText = ""
             FileManager(FileIndex).Dirty = True
         Else
@@ -663,7 +664,7 @@ Public Class FormODGrid
         If Me.Spread.IsCurrentCellInEditMode Then
             Dim textin As System.Windows.Forms.TextBox = Spread.EditingControl
             'put into clipboard
-            Call Clipboard.SetText(textin.SelectedText)
+            If textin.SelectedText <> "" Then Call Clipboard.SetText(textin.SelectedText)
         Else
             'Code to handle multiple samples
             Dim clipStr As String
@@ -785,6 +786,7 @@ Public Class FormODGrid
         If FileManager(FileIndex).Dirty Then
             If MsgBox("File must be saved before reduction." & vbCrLf & vbCrLf & "Do you wish to save it now?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, Me.Text) = MsgBoxResult.Yes Then
                 SaveFile()
+                If FileManager(FileIndex).Dirty Then Exit Sub
             Else
                 Exit Sub
             End If

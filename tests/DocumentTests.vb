@@ -29,11 +29,20 @@ Public Class DocumentTests
         Menu("File", "1 " & gone)
         StringAssert.Contains("File not found", message(1))
         Assert.AreEqual(1, Main.MdiChildren.Length, "the missing file leaves no document")
+
+        ' An empty file, as Save writes for a document without samples, opens as an empty document.
+        Dim empty As String = Path.Combine(Folder, "empty.zod")
+        File.WriteAllText(empty, "")
+        Assert.AreEqual(0, Samples(OpenZod(empty)).numSamples)
     End Sub
 
     <Test>
     Public Sub SaveAsThenOpenAgainGivesTheSameSamples()
         Dim plot As FormODChart = OpenZod(WriteZod("first.zod", 2))
+        ' The working folder is gone, so a fixed path such as C:\Data\tmp.zod cannot be written.
+        Dim gone As String = Directory.CreateDirectory(Path.Combine(Folder, "gone")).FullName
+        Environment.CurrentDirectory = gone
+        Directory.Delete(gone)
         Dim copy As String = Path.Combine(Folder, "copy.zod")
         OnModal(ChooseFile(copy))
         Menu("File", "Save As...")
@@ -41,7 +50,7 @@ Public Class DocumentTests
         Assert.AreEqual(Folder & Path.DirectorySeparatorChar, SaveDirectory)
         plot.Close()
 
-        ' A new document saved twice, each time to a new name.
+        ' A new document saved twice, by Save and by Save As, each time to a new name.
         OnModal(Sub(f) Click(f, "Select"))
         Menu("File", "New...")
         Clipboard.SetText(SampleLine("N1", 3))
@@ -49,7 +58,7 @@ Public Class DocumentTests
         Assert.IsTrue(MenuEnabled("File", "Save"))
         For Each name As String In {"new1.zod", "new2.zod"}
             OnModal(ChooseFile(Path.Combine(Folder, name)))
-            Menu("File", "Save As...")
+            Menu("File", If(name = "new1.zod", "Save", "Save As..."))
             Assert.AreEqual(SampleLine("N1", 3), File.ReadAllText(Path.Combine(Folder, name)))
         Next
         Assert.IsFalse(MenuEnabled("File", "Save"), "saved")
@@ -68,10 +77,10 @@ Public Class DocumentTests
         Return {b(0), b(1), CByte((b(3) And &H80) Or (b(2) And &H7F)), CByte(exponent)}
     End Function
 
-    <Test>
-    Public Sub ImportReadsTheOlderSoftwaresDataFile()
+    ' Two samples in the older software's data file, with this first wavelength.
+    Private Function OldDataFile(ByVal firstWave As Single) As String
         Dim data As New List(Of Byte)
-        Dim header() As Single = {2, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 2, 183, 850, 1}
+        Dim header() As Single = {2, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 2, 183, firstWave, 1}
         For Each v As Single In header
             data.AddRange(MBF(v))
         Next
@@ -85,8 +94,28 @@ Public Class DocumentTests
                 data.AddRange(MBF(10 * n + c))
             Next
         Next
-        Dim fileName As String = Path.Combine(Folder, "old.dat")
+        Dim fileName As String = Path.Combine(Folder, firstWave & ".dat")
         File.WriteAllBytes(fileName, data.ToArray())
+        Return fileName
+    End Function
+
+    <Test>
+    Public Sub ImportReadsTheOlderSoftwaresDataFile()
+        Dim fileName As String = OldDataFile(850)
+        Dim message As New List(Of String)
+        OnModal(ChooseFile(OldDataFile(852)))
+        OnModal(Press("OK", message))
+        Menu("File", "Import...")
+        StringAssert.Contains("not compatible", message(0))
+        Assert.IsEmpty(Main.MdiChildren, "a file of other wavelengths is not loaded")
+
+        Using locked As New FileStream(fileName, FileMode.Open, FileAccess.ReadWrite, FileShare.None)
+            OnModal(ChooseFile(fileName))
+            OnModal(Press("OK", message))
+            Menu("File", "Import...")
+        End Using
+        StringAssert.Contains("error has occured trying to import", message(1))
+        Active.Close()
 
         OnModal(ChooseFile(fileName))
         Menu("File", "Import...")
@@ -130,6 +159,20 @@ Public Class DocumentTests
         Assert.AreEqual("S3", grid.Spread.Rows(2).Cells(0).Value)
         StringAssert.EndsWith("of 3", Footer(plot), "the plot view of the file follows")
         Assert.IsTrue(FileManager(grid.FileIndex).Dirty)
+
+        ' In a cell being edited, Copy and Cut take the selected text, which may be none.
+        grid.Spread.CurrentCell = grid.Spread.Rows(0).Cells(0)
+        grid.Spread.BeginEdit(False)
+        Dim text As TextBox = CType(grid.Spread.EditingControl, TextBox)
+        text.Select(0, 1)
+        Menu("Edit", "Cut")
+        Assert.AreEqual("S", Clipboard.GetText())
+        Assert.AreEqual("2", text.Text)
+        text.Select(0, 0)
+        Menu("Edit", "Cut")
+        Assert.AreEqual("2", text.Text)
+        Menu("Edit", "Copy")
+        grid.Spread.CancelEdit()
     End Sub
 
     <Test>
@@ -171,6 +214,17 @@ Public Class DocumentTests
                 End Sub)
         Menu("Edit", "Mass Delete...")
         Assert.AreEqual("S1,S3,S4,S6", IDs(plot))
+
+        Menu("Data", "Grid View")
+        FileManager(plot.FileIndex).Dirty = False
+        OnModal(Sub(f)
+                    CType(f, FormEnterSampleIDs).txtIDs.Text = "S3"
+                    Click(f, "OK")
+                End Sub)
+        OnModal(Press("Yes"))
+        Menu("Edit", "Mass Delete...")
+        Assert.AreEqual("S1,S4,S6", IDs(plot))
+        Assert.IsTrue(FileManager(plot.FileIndex).Dirty, "also from the grid view")
     End Sub
 
     <Test>

@@ -43,7 +43,7 @@ Public MustInherit Class ProgramTest
     Public Sub StartProgram()
         Folder = Path.Combine(Path.GetTempPath(), "caltest-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Folder)
-        ' The program writes its temporary copy, C:\Data\tmp.zod, to the working folder here.
+        ' Paths without a folder here, such as the default C:\Data\, land in the working folder.
         Environment.CurrentDirectory = Folder
         ReDim FileManager(-1)
         ReDim SampleFiles(-1)

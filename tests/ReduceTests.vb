@@ -92,6 +92,21 @@ Public Class ReduceTests
     End Sub
 
     <Test>
+    Public Sub AChangedDocumentIsReducedOnlyOnceSaved()
+        OnModal(Sub(f) Click(f, "Select"))
+        Menu("File", "New...")
+        Clipboard.SetText(SampleLine("U1", 1))
+        Menu("Edit", "Paste")
+        For Each view As String In {"Grid View", "Plot View"}
+            If view = "Plot View" Then Menu("Data", view)
+            OnModal(Press("Yes"))
+            OnModal(Press("Cancel"))
+            Menu("Data", "Reduce")
+            Assert.IsEmpty(Unexpected, "no reduction when the Save dialog is cancelled")
+        Next
+    End Sub
+
+    <Test>
     Public Sub ANonNumericTumbleCountIsRefused()
         OpenZod(RuleFile(20))
         Dim message As New List(Of String)
