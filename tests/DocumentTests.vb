@@ -199,28 +199,19 @@ Public Class DocumentTests
     <Test>
     Public Sub MassDeleteRemovesTheSamplesWhoseIDsAreEntered()
         Dim plot As FormODChart = OpenZod(WriteZod("m.zod", 6))
-        OnModal(Sub(f)
-                    CType(f, FormEnterSampleIDs).txtIDs.Text = "S5, S2" & vbCrLf & "S9" & vbCrLf & "S2"
-                    Click(f, "OK")
-                End Sub)
+        OnModal(EnterIDs("S5, S2" & vbCrLf & "S9" & vbCrLf & "S2"))
         OnModal(Press("Yes"))
         Menu("Edit", "Mass Delete...")
         Assert.AreEqual("S1,S3,S4,S6", IDs(plot))
         Assert.IsTrue(FileManager(plot.FileIndex).Dirty)
 
-        OnModal(Sub(f)
-                    CType(f, FormEnterSampleIDs).txtIDs.Text = "S1"
-                    Click(f, "Cancel")
-                End Sub)
+        OnModal(EnterIDs("S1", "Cancel"))
         Menu("Edit", "Mass Delete...")
         Assert.AreEqual("S1,S3,S4,S6", IDs(plot))
 
         Menu("Data", "Grid View")
         FileManager(plot.FileIndex).Dirty = False
-        OnModal(Sub(f)
-                    CType(f, FormEnterSampleIDs).txtIDs.Text = "S3"
-                    Click(f, "OK")
-                End Sub)
+        OnModal(EnterIDs("S3"))
         OnModal(Press("Yes"))
         Menu("Edit", "Mass Delete...")
         Assert.AreEqual("S1,S4,S6", IDs(plot))
@@ -230,28 +221,19 @@ Public Class DocumentTests
     <Test>
     Public Sub SearchFocusesTheSampleOrSaysItIsAbsent()
         Dim plot As FormODChart = OpenZod(WriteZod("s.zod", 5))
-        OnModal(Sub(f)
-                    CType(f, FormEnterID).txtID.Text = "S4"
-                    Click(f, "OK")
-                End Sub)
+        OnModal(SearchFor("S4"))
         Menu("Edit", "Search...")
         StringAssert.StartsWith("Sample 4 of 5", Footer(plot))
         Assert.AreEqual(6, plot.Chart.Series.Count, "the whole file is overlaid, with the focus on top")
 
         Dim message As New List(Of String)
-        OnModal(Sub(f)
-                    CType(f, FormEnterID).txtID.Text = "S9"
-                    Click(f, "OK")
-                End Sub)
+        OnModal(SearchFor("S9"))
         OnModal(Press("OK", message))
         Menu("Edit", "Search...")
         StringAssert.Contains("Sample S9 is not present", message(0))
 
         Menu("Data", "Grid View")
-        OnModal(Sub(f)
-                    CType(f, FormEnterID).txtID.Text = "S2"
-                    Click(f, "OK")
-                End Sub)
+        OnModal(SearchFor("S2"))
         Menu("Edit", "Search...")
         Dim grid As FormODGrid = CType(Active, FormODGrid)
         Assert.AreEqual(1, grid.Spread.SelectedRows.Count)

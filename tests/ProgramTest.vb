@@ -127,6 +127,22 @@ Public MustInherit Class ProgramTest
         Return String.Join(",", Enumerable.Range(1, s.numSamples).Select(Function(i) s.SampleArray(i).ID))
     End Function
 
+    ''' <summary>An answer to the window that asks for sample IDs: these, then a button.</summary>
+    Protected Shared Function EnterIDs(ByVal ids As String, Optional ByVal button As String = "OK") As Action(Of Form)
+        Return Sub(f)
+                   CType(f, FormEnterSampleIDs).txtIDs.Text = ids
+                   Click(f, button)
+               End Sub
+    End Function
+
+    ''' <summary>An answer to Edit > Search's window: this ID, then OK.</summary>
+    Protected Shared Function SearchFor(ByVal id As String) As Action(Of Form)
+        Return Sub(f)
+                   CType(f, FormEnterID).txtID.Text = id
+                   Click(f, "OK")
+               End Sub
+    End Function
+
     Protected Function Footer(ByVal plot As FormODChart) As String
         Return plot.Chart.Titles(1).Text.Split({"   "}, StringSplitOptions.None)(0)
     End Function

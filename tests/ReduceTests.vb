@@ -36,10 +36,7 @@ Public Class ReduceTests
                     setup.RadTypeFast.Checked = fast
                     setup.radTypeSlow.Checked = Not fast
                     If exclude <> "" Then
-                        OnModal(Sub(ids)
-                                    CType(ids, FormEnterSampleIDs).txtIDs.Text = exclude
-                                    Click(ids, "OK")
-                                End Sub)
+                        OnModal(EnterIDs(exclude))
                         Click(setup, "Exclude")
                     End If
                     Click(setup, "OK")
