@@ -94,7 +94,7 @@ Public Class FormNewFile
             Me.Close()
         End If
     End Sub
-    Private Sub DoubleClink(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstFileType.DoubleClick
+    Private Sub lstFileType_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles lstFileType.DoubleClick
         FileTypeChosen()
     End Sub
     Private Sub btnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancel.Click

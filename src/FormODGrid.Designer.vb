@@ -31,7 +31,7 @@ Partial Class FormODGrid
         Me.PlotViewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PredictToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ReduceToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.DloadToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
         Me.MergeConstituentsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.OpenFileDialog = New System.Windows.Forms.OpenFileDialog()
@@ -67,7 +67,7 @@ Partial Class FormODGrid
         '
         'DataToolStripMenuItem
         '
-        Me.DataToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CollectToolStripMenuItem, Me.PlotViewToolStripMenuItem, Me.PredictToolStripMenuItem, Me.ReduceToolStripMenuItem, Me.ToolStripMenuItem2, Me.ToolStripSeparator1, Me.MergeConstituentsToolStripMenuItem})
+        Me.DataToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CollectToolStripMenuItem, Me.PlotViewToolStripMenuItem, Me.PredictToolStripMenuItem, Me.ReduceToolStripMenuItem, Me.DloadToolStripMenuItem, Me.ToolStripSeparator1, Me.MergeConstituentsToolStripMenuItem})
         Me.DataToolStripMenuItem.MergeAction = System.Windows.Forms.MergeAction.Insert
         Me.DataToolStripMenuItem.MergeIndex = 2
         Me.DataToolStripMenuItem.Name = "DataToolStripMenuItem"
@@ -98,11 +98,11 @@ Partial Class FormODGrid
         Me.ReduceToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
         Me.ReduceToolStripMenuItem.Text = "&Reduce"
         '
-        'ToolStripMenuItem2
+        'DloadToolStripMenuItem
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(209, 22)
-        Me.ToolStripMenuItem2.Text = "Download Sa&ved Samples"
+        Me.DloadToolStripMenuItem.Name = "DloadToolStripMenuItem"
+        Me.DloadToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
+        Me.DloadToolStripMenuItem.Text = "Download Sa&ved Samples"
         '
         'ToolStripSeparator1
         '
@@ -144,7 +144,7 @@ Partial Class FormODGrid
     Friend WithEvents PlotViewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PredictToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ReduceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DloadToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents MergeConstituentsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents OpenFileDialog As System.Windows.Forms.OpenFileDialog

@@ -47,7 +47,7 @@ Public Class FormODGrid
 
         Dim zodfile As Boolean = False
         If zodfile Then
-            ToolStripMenuItem2.Text = "Convert Raw Data"
+            DloadToolStripMenuItem.Text = "Convert Raw Data"
         End If
 
         ' Cleared again in ClosingForm.
@@ -523,18 +523,18 @@ Public Class FormODGrid
     Public Sub MassDelete()
         ' this command will delete several samples (possibly but inputing a list of samples)
 
-        Dim secondarySub As Boolean
+        Dim userResponse As Boolean
         Dim counter As Integer
         ' Clears any previous list. FormEnterSampleIDs reads IDListPointer to know which file the
         ' IDs belong to.
         ReDim IDList(0)
         IDListPointer = dPointer
 
-        secondarySub = FormEnterSampleIDs.ShowDialog = DialogResult.OK
-        If secondarySub = True Then
+        userResponse = FormEnterSampleIDs.ShowDialog = DialogResult.OK
+        If userResponse = True Then
             'second prompt for deleting
-            secondarySub = MsgBox("Delete selected samples?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm") = MsgBoxResult.No
-            If secondarySub Then
+            userResponse = MsgBox("Delete selected samples?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Confirm") = MsgBoxResult.No
+            If userResponse Then
                 Exit Sub
             End If
         Else
@@ -569,7 +569,7 @@ Public Class FormODGrid
 
         ' if in an edit then this is standard "delete" otherwise, this
         ' will delete selected rows
-        Dim secondarySub As Boolean
+        Dim userResponse As Boolean
         Dim counter As Integer
 
 
@@ -579,8 +579,8 @@ Public Class FormODGrid
             FileManager(FileIndex).Dirty = True
         Else
             'ask user to confirm
-            secondarySub = MsgBox("Delete all selected samples?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No
-            If secondarySub = True Then
+            userResponse = MsgBox("Delete all selected samples?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.No
+            If userResponse = True Then
                 Exit Sub
             End If
 
@@ -797,7 +797,7 @@ Public Class FormODGrid
         FormMLRSetup.ShowDialog()
     End Sub
 
-    Private Sub ToolStripMenuItem2_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripMenuItem2.Click
+    Private Sub DloadToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles DloadToolStripMenuItem.Click
         DownloadSavedSamples(dPointer)
         FileManager(FileIndex).Dirty = True
         If FileManager(FileIndex).PlotView Then

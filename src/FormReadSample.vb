@@ -346,7 +346,7 @@ Public Class FormReadSample
     ''' Offset into printOut already printed, kept between PrintPage calls. It is reset to 0 after
     ''' the last page so the next print starts from the beginning.
     ''' </summary>
-    Private l As Integer
+    Private printedChars As Integer
     Private Sub btnPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPrint.Click
         ' The report is built from the text boxes as shown. A constituent with zero slope
         ' therefore prints as an empty line.
@@ -387,8 +387,8 @@ Public Class FormReadSample
 
         Dim settings As PageSettings = PrintDocument.DefaultPageSettings
 
-        Dim vPrintableArea As Integer
-        Dim numChars As Integer
+        Dim charsFitted As Integer
+        Dim linesFilled As Integer
         Dim line As Integer
         Dim bounds As RectangleF
 
@@ -413,26 +413,26 @@ Public Class FormReadSample
         Dim sf As New StringFormat(StringFormatFlags.LineLimit)
         ' Measure exactly the text drawn below, prefix included, so the fitted count matches what
         ' appears on the page.
-        e.Graphics.MeasureString("" + vbCrLf + vbCrLf + vbCrLf + Mid(printOut, l + 1), myFont, New SizeF(vWidth, vHeight), sf, vPrintableArea, numChars)
+        e.Graphics.MeasureString("" + vbCrLf + vbCrLf + vbCrLf + Mid(printOut, printedChars + 1), myFont, New SizeF(vWidth, vHeight), sf, charsFitted, linesFilled)
         e.Graphics.DrawString(mytext, sectionFont, System.Drawing.Brushes.Black, bounds, sf)
         e.Graphics.DrawLine(Drawing.Pens.Black, vLeft, vTop + 20, vLeft + vWidth, vTop + 20)
 
         ' The three blank lines leave room for the heading and rule drawn above in the same
         ' bounds.
-        e.Graphics.DrawString("" + vbCrLf + vbCrLf + vbCrLf + Mid(printOut, l + 1), myFont, System.Drawing.Brushes.Black, bounds, sf)
+        e.Graphics.DrawString("" + vbCrLf + vbCrLf + vbCrLf + Mid(printOut, printedChars + 1), myFont, System.Drawing.Brushes.Black, bounds, sf)
 
         ' MeasureString's first count is the characters that fit, including the six characters of
         ' the three leading CrLf pairs. Subtracting 6 leaves only the printOut characters used on
         ' this page.
-        l = l + (vPrintableArea - 6)
+        printedChars = printedChars + (charsFitted - 6)
 
-        ' Ask for another page while unprinted text remains. Each page resumes at Mid(printOut, l
-        ' + 1), since Mid is 1-based.
-        If l < Me.printOut.Length Then
+        ' Ask for another page while unprinted text remains. Each page resumes at Mid(printOut,
+        ' printedChars + 1), since Mid is 1-based.
+        If printedChars < Me.printOut.Length Then
             e.HasMorePages = True
         Else
             e.HasMorePages = False
-            l = 0
+            printedChars = 0
         End If
 
         myFont.Dispose()
