@@ -56,7 +56,7 @@ Public Class FormMLRSetup
         ' even, so 130 samples give 6.5, then 6.
         tum = 0.05 * SampleFiles(sampIndex).numSamples
         intTum = tum
-        If tum - Val(intTum) > 0.5 Then
+        If tum - intTum > 0.5 Then
             intTum = intTum + 1
         End If
         txtTumbles.Text = intTum

@@ -408,9 +408,6 @@ Public Class FormODChart
 
                 If .ShowDialog = DialogResult.OK Then
 
-                    Dim tmp As String
-                    tmp = .FileName
-                    tmp.Replace(".zod", ".tmp")
                     If Directory.Exists(SaveDirectory) = False Then
                         System.IO.Directory.CreateDirectory(SaveDirectory)
                     End If
@@ -442,9 +439,6 @@ Public Class FormODChart
             .InitialDirectory = SaveDirectory
 
             If .ShowDialog = DialogResult.OK Then
-                Dim tmp As String
-                tmp = .FileName
-                tmp.Replace(".zod", ".tmp")
                 If Directory.Exists(SaveDirectory) = False Then
                     System.IO.Directory.CreateDirectory(SaveDirectory)
                 End If
@@ -523,7 +517,6 @@ Public Class FormODChart
             FileManager(FileIndex).Dirty = False
 
             ' Disable Save on menus
-            Dim parentMain As FormMain = Me.ParentForm
             FormMain.EnableMenus("zod", False, highlight)
 
 
@@ -1046,8 +1039,6 @@ Public Class FormODChart
             clickedPoint = DirectCast(hit.Object, DataPoint)
             Debug.WriteLine("Closest point: " & clickedPoint.XValue.ToString() + "," + clickedPoint.YValues(0).ToString())
             Debug.WriteLine("Index: " & hit.PointIndex.ToString() & ",  " & " Series:" & hit.Series.Name)
-            ' Need to get the index of the DataPoint clicked
-            Dim index As Integer = hit.PointIndex + 1
             ' The series name, such as " 3", converts to the integer view position. Clicking the
             ' red focus series gives a position past the view, which SetFocused resets to 1.
             FileFocused = hit.Series.Name

@@ -195,7 +195,6 @@ Public Class FormODGrid
         ' to the working file
 
         Dim userResponse As Boolean
-        Dim fName As String
         ' get name
         If Len(FileManager(FileIndex).Name) < 4 Then
 
@@ -208,8 +207,6 @@ Public Class FormODGrid
 
                 userResponse = .ShowDialog = DialogResult.OK
                 If userResponse = True Then
-                    fName = .FileName
-                    fName.Replace(".zod", ".tmp")
                     If Not Directory.Exists(SaveDirectory) Then
                         Directory.CreateDirectory(SaveDirectory)
                     End If
@@ -229,7 +226,6 @@ Public Class FormODGrid
 
     Public Sub SaveAs()
         Dim userResponse As Boolean
-        Dim fName As String
         ' get name
         With SaveFileDialog
             .AddExtension = True
@@ -241,8 +237,6 @@ Public Class FormODGrid
 
 
             If userResponse = True Then
-                fName = .FileName
-                fName.Replace(".zod", ".tmp")
                 If Not Directory.Exists(SaveDirectory) Then
                     Directory.CreateDirectory(SaveDirectory)
                 End If
@@ -500,7 +494,7 @@ Public Class FormODGrid
     Public Sub Search()
         ' we have a form that allows the user to enter an ID for searching.
         ' after want the form to highlight that sample if it is present. 
-        Dim searchResult As Boolean = 0
+        Dim searchResult As Boolean
         searchResult = FormEnterID.ShowDialog = DialogResult.OK
         If searchResult Then
 
@@ -659,7 +653,6 @@ Public Class FormODGrid
 
         ' The clipboard is emptied first, so copying with no selection leaves it empty.
         Clipboard.Clear()
-        Dim frmMainParent = CType(ParentForm, FormMain)
 
         If Me.Spread.IsCurrentCellInEditMode Then
             Dim textin As System.Windows.Forms.TextBox = Spread.EditingControl

@@ -22,11 +22,11 @@ Public Class FormReadSample
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", Nothing) Is Nothing Then
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", "Company Name")
         End If
-        Name1 = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", Nothing), String)
+        Name1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", Nothing)
         If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", Nothing) Is Nothing Then
             My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", "Address")
         End If
-        Name2 = CType(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", Nothing), String)
+        Name2 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", Nothing)
         txtComp.Text = Name1
         txtAddy.Text = Name2
 
@@ -277,7 +277,7 @@ Public Class FormReadSample
         ' not exceed 32.
         For i As Integer = 1 To numWavelengths
             Debug.WriteLine("Adding point : (" + CStr(Wavelength(i)) + ", " + CStr(ods(i)) + ")")
-            Chart.Series("1").Points.AddXY(CType(Wavelength(i), Double), ods(i))
+            Chart.Series("1").Points.AddXY(Wavelength(i), ods(i))
         Next
 
         Chart.ResetAutoValues()
@@ -389,7 +389,6 @@ Public Class FormReadSample
 
         Dim charsFitted As Integer
         Dim linesFilled As Integer
-        Dim line As Integer
         Dim bounds As RectangleF
 
         ' The box reaches 40 past each margin. For example, an 850 x 1100 page with 100 margins
@@ -408,7 +407,6 @@ Public Class FormReadSample
             vWidth = tmp
         End If
 
-        line = vHeight / myFont.Height
         bounds = New RectangleF(vLeft, vTop, vWidth, vHeight)
         Dim sf As New StringFormat(StringFormatFlags.LineLimit)
         ' Measure exactly the text drawn below, prefix included, so the fitted count matches what
