@@ -35,10 +35,10 @@ Public Class FormMLRSetup
         For i = 1 To 12
             listCons.Items.Add("Con " & i)
             ' Missing values are seeded with "0" so the read below always finds a value.
-            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "MLRCon" & i, Nothing) Is Nothing Then
-                My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "MLRCon" & i, "0")
+            If My.Computer.Registry.GetValue(SettingsKey, "MLRCon" & i, Nothing) Is Nothing Then
+                My.Computer.Registry.SetValue(SettingsKey, "MLRCon" & i, "0")
             End If
-            If Val(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "MLRCon" & i, Nothing)) = 1 Then
+            If Val(My.Computer.Registry.GetValue(SettingsKey, "MLRCon" & i, Nothing)) = 1 Then
                 listCons.SetItemCheckState(i - 1, CheckState.Checked)
             End If
         Next
@@ -78,10 +78,10 @@ Public Class FormMLRSetup
             For i = 1 To 12
                 If listCons.GetItemCheckState(i - 1) = CheckState.Checked Then
                     ConOptions(i) = True
-                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "MLRCon" & i, "1")
+                    My.Computer.Registry.SetValue(SettingsKey, "MLRCon" & i, "1")
                 Else
                     ConOptions(i) = False
-                    My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "MLRCon" & i, "0")
+                    My.Computer.Registry.SetValue(SettingsKey, "MLRCon" & i, "0")
                 End If
             Next
             MLRFast = RadTypeFast.Checked

@@ -159,7 +159,7 @@ Public Class FormMain
         names.Remove(fileName)
         names.Insert(0, fileName)
         For i As Integer = 1 To Math.Min(numMRU, names.Count)
-            My.Computer.Registry.SetValue(settingsKey, "MRU" & i, names(i - 1))
+            My.Computer.Registry.SetValue(SettingsKey, "MRU" & i, names(i - 1))
         Next
         ShowMRU()
     End Sub
@@ -167,7 +167,7 @@ Public Class FormMain
     Private Function ReadMRU() As List(Of String)
         Dim names As New List(Of String)
         For i As Integer = 1 To numMRU
-            Dim name As Object = My.Computer.Registry.GetValue(settingsKey, "MRU" & i, Nothing)
+            Dim name As Object = My.Computer.Registry.GetValue(SettingsKey, "MRU" & i, Nothing)
             If name IsNot Nothing AndAlso name <> "" Then names.Add(name)
         Next
         Return names

@@ -509,7 +509,7 @@ Public Class FormODChart
             Next
 
             SaveDirectory = fileName
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "SaveDirectory", SaveDirectory)
+            My.Computer.Registry.SetValue(SettingsKey, "SaveDirectory", SaveDirectory)
 
             ' Set document details
             Text = tmpfilename
@@ -921,12 +921,12 @@ Public Class FormODChart
         If Clipboard.ContainsText() Then
             ' Splitting on CR, then on LF, handles CRLF, CR-only and LF-only text. For "a" CR LF
             ' "b", the second piece splits into "" and "b", and "" is skipped by the length test.
-            sampleText = (Clipboard.GetText()).Split(Chr(13))
+            sampleText = (Clipboard.GetText()).Split(vbCr)
             For tmp = 0 To UBound(sampleText)
                 ' This keeps the window responsive while long pastes run.
                 Application.DoEvents()
-                If InStr(sampleText(tmp), Chr(10)) > 0 Then
-                    sample = sampleText(tmp).Split(Chr(10))
+                If InStr(sampleText(tmp), vbLf) > 0 Then
+                    sample = sampleText(tmp).Split(vbLf)
                     For tmp1 = 0 To UBound(sample)
                         ' In the LF path, pieces of 10 characters or fewer are not pasted.
                         If sample(tmp1).Length > 10 Then
@@ -1120,7 +1120,7 @@ Public Class FormODChart
                 x = 0   ' counts the wavelengths running the total
 
                 ' Get ID
-                f.Seek(PastePos, 0)     ' 0 = seek from the beginning of the file
+                f.Seek(PastePos, SeekOrigin.Begin)
                 f.Read(Byteout, 0, 4)
                 PastePos = PastePos + 4
                 ' The sample ID is stored as a 4-byte float like the other values, and becomes the
@@ -1135,7 +1135,7 @@ Public Class FormODChart
                     ' 856, slots 0, 2 and 6 are read and slots 1, 3, 4 and 5 are skipped.
                     ' Wavelength must hold ascending integers, or no slot matches.
                     If x = (Wavelength(i) - Wavelength(1)) Then
-                        f.Seek(PastePos, 0)
+                        f.Seek(PastePos, SeekOrigin.Begin)
                         f.Read(Byteout, 0, 4)
                         sTmp &= vbTab & MBF_to_IEEE(Byteout, 0)
                         i = i + 1
@@ -1150,7 +1150,7 @@ Public Class FormODChart
                 For j = 1 To 14
                     ' Fourteen 4-byte values follow the kept OD slots of each sample. PastePos
                     ' must end exactly at the next sample's ID.
-                    f.Seek(PastePos, 0)
+                    f.Seek(PastePos, SeekOrigin.Begin)
                     f.Read(Byteout, 0, 4)
                     sTmp &= vbTab & MBF_to_IEEE(Byteout, 0)
                     PastePos = PastePos + 4

@@ -326,7 +326,7 @@ Public Class FormODGrid
             Next
             SaveDirectory = fileName
             ' Stored under the current user's registry hive.
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "SaveDirectory", SaveDirectory)
+            My.Computer.Registry.SetValue(SettingsKey, "SaveDirectory", SaveDirectory)
 
 
             ' set dirty flag to clean 
@@ -436,7 +436,7 @@ Public Class FormODGrid
     Private Sub txtEdit_Keypress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         If Spread.CurrentCell.ColumnIndex > 1 Then
             ' Accepts digits, backspace, and a single "." per edit. Every other key is swallowed.
-            If IsNumeric(e.KeyChar.ToString) Or e.KeyChar = Chr(8) Or (e.KeyChar = "." And Not usedPoint) Then
+            If IsNumeric(e.KeyChar.ToString) Or e.KeyChar = vbBack Or (e.KeyChar = "." And Not usedPoint) Then
                 e.Handled = False
                 If e.KeyChar = "." Then
                     usedPoint = True

@@ -12,7 +12,7 @@ Public Class FormPredictionSetup
             Exit Sub
         End If
         For i As Integer = 0 To UBound(cProds50)
-            cboProduct.Items.Add((i + 1) & ". " & cProds50(i).pname.Trim(Chr(0)))
+            cboProduct.Items.Add((i + 1) & ". " & cProds50(i).pname.Trim(vbNullChar))
         Next
         cboProduct.SelectedIndex = 0
     End Sub

@@ -19,14 +19,14 @@ Public Class FormReadSample
 
     Private Sub FormReadSample_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         'Set names
-        If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", Nothing) Is Nothing Then
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", "Company Name")
+        If My.Computer.Registry.GetValue(SettingsKey, "Name1", Nothing) Is Nothing Then
+            My.Computer.Registry.SetValue(SettingsKey, "Name1", "Company Name")
         End If
-        Name1 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", Nothing)
-        If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", Nothing) Is Nothing Then
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", "Address")
+        Name1 = My.Computer.Registry.GetValue(SettingsKey, "Name1", Nothing)
+        If My.Computer.Registry.GetValue(SettingsKey, "Name2", Nothing) Is Nothing Then
+            My.Computer.Registry.SetValue(SettingsKey, "Name2", "Address")
         End If
-        Name2 = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", Nothing)
+        Name2 = My.Computer.Registry.GetValue(SettingsKey, "Name2", Nothing)
         txtComp.Text = Name1
         txtAddy.Text = Name2
 
@@ -72,7 +72,7 @@ Public Class FormReadSample
             txtID.Enabled = True
             Name1 = txtComp.Text
             ' The edited text is saved only when Done is pressed.
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name1", Name1)
+            My.Computer.Registry.SetValue(SettingsKey, "Name1", Name1)
         End If
     End Sub
 
@@ -95,7 +95,7 @@ Public Class FormReadSample
             btnRead.Enabled = True
             txtID.Enabled = True
             Name2 = txtAddy.Text
-            My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Veldevex\AccuLean IQIQ", "Name2", Name2)
+            My.Computer.Registry.SetValue(SettingsKey, "Name2", Name2)
         End If
     End Sub
 
@@ -112,33 +112,33 @@ Public Class FormReadSample
                 CalculateResults()
 
                 ' cPredicting is 1-based and cProds50 is 0-based. Names are NUL-padded, so
-                ' trailing Chr(0) is stripped before display.
-                txtProd.Text = "Product: " + cProds50(cPredicting - 1).pname.Trim(Chr(0)) + vbTab + "ID: " + txtID.Text
+                ' trailing NULs are stripped before display.
+                txtProd.Text = "Product: " + cProds50(cPredicting - 1).pname.Trim(vbNullChar) + vbTab + "ID: " + txtID.Text
 
                 ' Zero slope marks a constituent with no calibration, so its result box is left
                 ' blank.
                 If cProds50(cPredicting - 1).con(1).slope = 0 Then
                     txtResults1.Text = ""
                 Else
-                    txtResults1.Text = cProds50(cPredicting - 1).con(1).cname.Trim(Chr(0)) + ": " + vbTab + FormatNumber(cpResults(1), 1)
+                    txtResults1.Text = cProds50(cPredicting - 1).con(1).cname.Trim(vbNullChar) + ": " + vbTab + FormatNumber(cpResults(1), 1)
                 End If
 
                 If cProds50(cPredicting - 1).con(2).slope = 0 Then
                     txtResults2.Text = ""
                 Else
-                    txtResults2.Text = cProds50(cPredicting - 1).con(2).cname.Trim(Chr(0)) + ": " + vbTab + FormatNumber(cpResults(2), 1)
+                    txtResults2.Text = cProds50(cPredicting - 1).con(2).cname.Trim(vbNullChar) + ": " + vbTab + FormatNumber(cpResults(2), 1)
                 End If
 
                 If cProds50(cPredicting - 1).con(3).slope = 0 Then
                     txtResults3.Text = ""
                 Else
-                    txtResults3.Text = cProds50(cPredicting - 1).con(3).cname.Trim(Chr(0)) + ": " + vbTab + FormatNumber(cpResults(3), 1)
+                    txtResults3.Text = cProds50(cPredicting - 1).con(3).cname.Trim(vbNullChar) + ": " + vbTab + FormatNumber(cpResults(3), 1)
                 End If
 
                 If cProds50(cPredicting - 1).con(4).slope = 0 Then
                     txtResults4.Text = ""
                 Else
-                    txtResults4.Text = cProds50(cPredicting - 1).con(4).cname.Trim(Chr(0)) + ": " + vbTab + FormatNumber(cpResults(4), 1)
+                    txtResults4.Text = cProds50(cPredicting - 1).con(4).cname.Trim(vbNullChar) + ": " + vbTab + FormatNumber(cpResults(4), 1)
                 End If
 
                 ' Taken after the results are computed. The printed heading uses this time.
@@ -352,7 +352,7 @@ Public Class FormReadSample
         ' therefore prints as an empty line.
         printOut = txtComp.Text + vbCrLf + _
                 txtAddy.Text + vbCrLf + vbCrLf + _
-                "Product: " + cProds50(cPredicting - 1).pname.Trim(Chr(0)) + vbCrLf + _
+                "Product: " + cProds50(cPredicting - 1).pname.Trim(vbNullChar) + vbCrLf + _
                 "ID: " + txtID.Text + vbCrLf + vbCrLf + _
                 txtResults1.Text + vbCrLf + _
                 txtResults2.Text + vbCrLf + _

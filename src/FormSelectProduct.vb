@@ -6,7 +6,7 @@ Public Class FormSelectProduct
     Private Sub FormSelectProduct_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         lstProducts.Items.Clear()
         For i As Integer = 0 To UBound(cProds50)
-            lstProducts.Items.Add((i + 1) & ". " & cProds50(i).pname.Trim(Chr(0)))
+            lstProducts.Items.Add((i + 1) & ". " & cProds50(i).pname.Trim(vbNullChar))
         Next
         lstProducts.SelectedIndex = Math.Max(cPredicting - 1, 0)
     End Sub

@@ -13,16 +13,16 @@ Public Module ModComm
     ''' to the user, when the instrument does not answer.
     ''' </summary>
     Private Function Ask(ByVal command As String) As List(Of String)
-        If My.Computer.Registry.GetValue(settingsKey, "InstrumentHost", Nothing) Is Nothing Then
-            My.Computer.Registry.SetValue(settingsKey, "InstrumentHost", "127.0.0.1")
+        If My.Computer.Registry.GetValue(SettingsKey, "InstrumentHost", Nothing) Is Nothing Then
+            My.Computer.Registry.SetValue(SettingsKey, "InstrumentHost", "127.0.0.1")
         End If
-        If My.Computer.Registry.GetValue(settingsKey, "InstrumentPort", Nothing) Is Nothing Then
-            My.Computer.Registry.SetValue(settingsKey, "InstrumentPort", "5025")
+        If My.Computer.Registry.GetValue(SettingsKey, "InstrumentPort", Nothing) Is Nothing Then
+            My.Computer.Registry.SetValue(SettingsKey, "InstrumentPort", "5025")
         End If
         Dim answer As New List(Of String)
         Try
             Using client As New TcpClient()
-                client.Connect(My.Computer.Registry.GetValue(settingsKey, "InstrumentHost", Nothing), CInt(My.Computer.Registry.GetValue(settingsKey, "InstrumentPort", Nothing)))
+                client.Connect(My.Computer.Registry.GetValue(SettingsKey, "InstrumentHost", Nothing), CInt(My.Computer.Registry.GetValue(SettingsKey, "InstrumentPort", Nothing)))
                 client.ReceiveTimeout = 10000
                 Dim reader As New StreamReader(client.GetStream())
                 Dim writer As New StreamWriter(client.GetStream())
